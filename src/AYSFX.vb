@@ -1,0 +1,28 @@
+Imports System.Text
+<Serializable()> Public Class AYSFX
+    Inherits AYMusic
+
+    ''' <summary>
+    ''' Reports problems with SFX like more than 4 beeps, important as Amstrad SFX only have 4 beeps
+    ''' </summary>
+    Public Event SFXStatusMessage(ByVal lengthOK As Boolean)
+
+    ''' <summary>
+    ''' Generate the function to playback this sfx
+    ''' </summary>
+    Public Overrides Sub GenerateAssemblyFns(ByVal sb As System.Text.StringBuilder)
+        ' One Play routine loads the same data four times, initialising on the first pass and
+        ' queueing on the other three, matching four records per channel.
+        sb.Append("." + Name + "Play")
+        For seg As Integer = 0 To 3
+            sb.Append(vbCrLf + "ld ix, " + Name)
+            If seg = 0 Then
+                sb.Append(vbCrLf + "call musicInit")
+            Else
+                sb.Append(vbCrLf + "call musicQueue")
+            End If
+        Next
+        sb.Append(vbCrLf + "ret" + vbCrLf + vbCrLf)
+    End Sub
+
+End Class
