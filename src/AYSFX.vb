@@ -7,6 +7,17 @@ Imports System.Text
     ''' </summary>
     Public Event SFXStatusMessage(ByVal lengthOK As Boolean)
 
+    Public Sub New()
+        AddHandler _lines.ListChanged, AddressOf linesChanged
+    End Sub
+
+    ''' <summary>
+    ''' Any change to the lines reports whether they still fit the 4 records a channel keeps.
+    ''' </summary>
+    Private Sub linesChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+        RaiseEvent SFXStatusMessage(_lines.Count <= 4)
+    End Sub
+
     ''' <summary>
     ''' Generate the function to playback this sfx
     ''' </summary>

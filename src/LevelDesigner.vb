@@ -354,4 +354,24 @@ Public Class LevelDesigner
         End If
     End Sub
 
+    Private Sub btnCopySprite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopySprite.Click
+        If _selectedLevel IsNot Nothing Then
+            ' Copy Level, named as Sprite.MakeCopy names copies
+            Dim aNewLevel As New GameLevel(_selectedLevel.Name & "(COPY)", _selectedLevel.Width, _selectedLevel.Height)
+            Array.Copy(_selectedLevel.Tiles, aNewLevel.Tiles, _selectedLevel.Tiles.Length)
+
+            ' Insert after the original
+            _spriteSet.LevelList.Insert(_spriteSet.LevelList.IndexOf(_selectedLevel) + 1, aNewLevel)
+
+            ' Select New Level
+            _selectedLevel = aNewLevel
+
+            ' Rebuild Level List
+            buildLevelList()
+
+            ' Rebuild
+            rebuildLevelTable()
+        End If
+    End Sub
+
 End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Shows generated assembly in txtAssembly.
+''' </summary>
+Public Class binaryFrm
+End Class
