@@ -25,6 +25,7 @@ Partial Class SoundFrm
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.btnNewTune = New System.Windows.Forms.ToolStripButton()
         Me.btnNewSFX = New System.Windows.Forms.ToolStripButton()
+        Me.btnAddLine = New System.Windows.Forms.ToolStripButton()
         Me.btnDelete = New System.Windows.Forms.ToolStripButton()
         Me.btnRename = New System.Windows.Forms.ToolStripButton()
         Me.btnTempo = New System.Windows.Forms.ToolStripButton()
@@ -45,7 +46,7 @@ Partial Class SoundFrm
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewTune, Me.btnNewSFX, Me.btnDelete, Me.btnRename, Me.btnTempo, Me.btnPlay, Me.btnAssembly, Me.btnPlayYM})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewTune, Me.btnNewSFX, Me.btnAddLine, Me.btnDelete, Me.btnRename, Me.btnTempo, Me.btnPlay, Me.btnAssembly, Me.btnPlayYM})
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.TabIndex = 0
         '
@@ -60,6 +61,12 @@ Partial Class SoundFrm
         Me.btnNewSFX.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.btnNewSFX.Name = "btnNewSFX"
         Me.btnNewSFX.Text = "New SFX"
+        '
+        'btnAddLine
+        '
+        Me.btnAddLine.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.btnAddLine.Name = "btnAddLine"
+        Me.btnAddLine.Text = "Add Line"
         '
         'btnDelete
         '
@@ -122,6 +129,7 @@ Partial Class SoundFrm
         '
         'dgvLines
         '
+        Me.dgvLines.AllowUserToAddRows = False
         Me.dgvLines.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvLines.Name = "dgvLines"
         Me.dgvLines.TabIndex = 2
@@ -161,6 +169,7 @@ Partial Class SoundFrm
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents btnNewTune As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnNewSFX As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAddLine As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnRename As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnTempo As System.Windows.Forms.ToolStripButton

@@ -54,6 +54,14 @@ Public Class SoundFrm
         buildMusicList(m)
     End Sub
 
+    ''' <summary>
+    ''' A new line comes from BindableLines. The grid has no new-row line, as Mono's grid fails on it.
+    ''' </summary>
+    Private Sub btnAddLine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddLine.Click
+        Dim m As AYMusic = selectedMusic()
+        If m IsNot Nothing Then m.Lines.AddNew()
+    End Sub
+
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim m As AYMusic = selectedMusic()
         If m IsNot Nothing Then

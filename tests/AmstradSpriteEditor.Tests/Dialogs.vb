@@ -57,6 +57,12 @@ Friend Module Dialogs
     Public Sub AnswerFile(ByVal path As String)
         AnswerNext(Function(f) IsFileDialog(f), _
                    Sub(f)
+                       ' Mono's file dialog lists the folder on a thread of its own, which must be done
+                       ' before the dialog closes, as it is when a person answers it.
+                       Dim listed As Date = Now.AddSeconds(1)
+                       While Now < listed
+                           Application.DoEvents()
+                       End While
                        Dim all As New List(Of Control)
                        Dim walk As Action(Of Control) = Sub(c)
                                                             all.Add(c)
@@ -111,9 +117,11 @@ Friend Module Programs
     End Function
 
     ''' <summary>
-    ''' Assembles generated code with pasmo, once rmem, byte and word read defs, defb and defw.
+    ''' Assembles generated code with pasmo, once rmem, byte and word read defs, defb and defw, and
+    ''' a label .name reads name: as pasmo writes it.
     ''' </summary>
     Public Sub Assemble(ByVal asm As String)
+        asm = Text.RegularExpressions.Regex.Replace(asm, "^\.(\w+)", "$1:", Text.RegularExpressions.RegexOptions.Multiline)
         asm = Text.RegularExpressions.Regex.Replace(asm, "^rmem ", "defs ", Text.RegularExpressions.RegexOptions.Multiline)
         asm = Text.RegularExpressions.Regex.Replace(asm, "^byte ", "defb ", Text.RegularExpressions.RegexOptions.Multiline)
         asm = Text.RegularExpressions.Regex.Replace(asm, "^word ", "defw ", Text.RegularExpressions.RegexOptions.Multiline)
