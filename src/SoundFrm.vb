@@ -113,8 +113,9 @@ Public Class SoundFrm
 
     Private Sub btnPlayYM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlayYM.Click
         If dlgOpenYM.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' a file that could not be read has been reported already, and is not played
             Dim ym As New YMStream(dlgOpenYM.FileName)
-            ym.Play()
+            If ym.Populated Then ym.Play()
         End If
     End Sub
 End Class

@@ -159,7 +159,7 @@ Public Class SoundTests
     End Sub
 
     <Fact>
-    Public Sub EntryCommandsWithNothingSelectedAreRefused()
+    Public Sub RefusesCommandsWithNothingSelectedAndFilesThatAreNoYM()
         Dim project As New SpriteSet
         project.Sound.MusicList.Add(New AYMusic With {.Name = "theme"})
         Using frm As New SoundFrm(project)
@@ -170,6 +170,14 @@ Public Class SoundTests
                 Assert.Equal("Select a tune or an SFX first.", said.Single)
             Next
             Assert.Equal("theme", project.Sound.MusicList.Single.Name)
+
+            ' a file that is no YM file is reported, and nothing is played
+            Dim notYM As String = Path.Combine(TempFolder(), "notes.ym")
+            File.WriteAllText(notYM, "not a tune")
+            AnswerFile(notYM)
+            Dim reported As List(Of String) = AnswerMessage(DialogResult.OK)
+            frm.btnPlayYM.PerformClick()
+            Assert.StartsWith("Error opening file", reported.Single)
         End Using
     End Sub
 
