@@ -93,9 +93,9 @@ Friend Module Dialogs
     Public Sub Press(ByVal c As Control, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
         Cursor.Position = c.PointToScreen(New Point(x, y))
         Dim args As New MouseEventArgs(button, 1, x, y, 0)
-        Dim onDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        onDown.Invoke(c, New Object() {args})
-        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {args})
+        For Each handler As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {args})
+        Next
     End Sub
 End Module
 
