@@ -6,7 +6,7 @@ Public Class AnimationFrm
     ''' <summary>
     ''' Shared so the choice outlives this window and is restored on the next open.
     ''' </summary>
-    Private Shared _selectedSprites As New List(Of Sprite)
+    Private Shared _selectedSprites As New List(Of AmstradGraphic)
     Private Shared _animHz As Integer = 50
 
     Private _spriteSet As SpriteSet = Nothing
@@ -48,12 +48,12 @@ Public Class AnimationFrm
         End If
 
     End Sub
-    Private _currFrame As Sprite = Nothing
+    Private _currFrame As AmstradGraphic = Nothing
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' get current sprite, increment until end of list , then start from the beginning
         Dim current As Boolean = False
-        Dim nextSprite As Sprite = Nothing
+        Dim nextSprite As AmstradGraphic = Nothing
         For Each lvSelectedItem As ListViewItem In lvSprites.SelectedItems
             If current Then
                 nextsprite = lvSelectedItem.Tag

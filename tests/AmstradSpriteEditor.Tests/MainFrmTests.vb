@@ -299,4 +299,41 @@ Public Class MainFrmTests
             Assert.Contains(".sprite_colours", texts(4))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AnimationListsEveryGraphicAndPlaysTheSelectedOnesInTurn()
+        Using frm As MainFrm = openMain()
+            Dim ship As Sprite = newSprite(frm, "ship", 4, 2)
+            newGraphic(frm, Sub(d) d.radLoadingScreen.Checked = True)
+            Dim screen As AmstradGraphic = frm.SpriteEditor1.SelectedSprite
+            newGraphic(frm, Sub(d) d.radPlusSprite.Checked = True)
+            Dim listed As New List(Of Object)
+            Dim shown As New List(Of Object)
+            Answer(Of AnimationFrm)(Sub(d)
+                                        listed.AddRange(d.lvSprites.Items.Cast(Of ListViewItem).Select(Function(li) li.Tag))
+                                        d.lvSprites.SelectedItems.Clear()
+                                        d.lvSprites.Items(0).Selected = True
+                                        d.lvSprites.Items(1).Selected = True
+                                        Dim watch As New Timer With {.Interval = 5}
+                                        Dim until As Date = Now.AddSeconds(3)
+                                        AddHandler watch.Tick, Sub()
+                                                                   If shown.Count = 0 OrElse shown.Last IsNot d.SpriteEditor1.SelectedSprite Then shown.Add(d.SpriteEditor1.SelectedSprite)
+                                                                   If Now > until Then
+                                                                       watch.Stop()
+                                                                       d.Close()
+                                                                   End If
+                                                               End Sub
+                                        watch.Start()
+                                    End Sub)
+            frm.mnuAnimation.PerformClick()
+            Assert.Equal(frm.SpriteEditor1.SelectedSpriteSet.ImageList.Cast(Of Object), listed)
+            Assert.Equal(3, listed.Count)
+            ' after the first frame, the two selected graphics take turns
+            Dim played As List(Of Object) = shown.Skip(1).ToList
+            Assert.True(played.Count >= 4)
+            Assert.Contains(ship, played)
+            Assert.Contains(screen, played)
+            Assert.All(played, Sub(g) Assert.True(g Is ship OrElse g Is screen))
+        End Using
+    End Sub
 End Class
