@@ -57,12 +57,6 @@ Friend Module Dialogs
     Public Sub AnswerFile(ByVal path As String)
         AnswerNext(Function(f) IsFileDialog(f), _
                    Sub(f)
-                       ' Mono's file dialog lists the folder on a thread of its own, which must be done
-                       ' before the dialog closes, as it is when a person answers it.
-                       Dim listed As Date = Now.AddSeconds(1)
-                       While Now < listed
-                           Application.DoEvents()
-                       End While
                        Dim all As New List(Of Control)
                        Dim walk As Action(Of Control) = Sub(c)
                                                             all.Add(c)
@@ -71,14 +65,39 @@ Friend Module Dialogs
                                                             Next
                                                         End Sub
                        walk(f)
-                       If path Is Nothing Then
-                           all.OfType(Of Button).First(Function(b) b.Text.Contains("Cancel")).PerformClick()
-                       Else
-                           all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                           all.OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
-                       End If
+                       ' Mono's file dialog lists its folder on a thread of its own, then makes
+                       ' thumbnails of the pictures in it on another, which holds a lock while it waits
+                       ' for this thread to show each one; closing the dialog takes that lock. So the
+                       ' answer waits for the listing, then is given while this thread holds the lock,
+                       ' however many pictures the folder holds.
+                       Dim view As Control = all.First(Function(c) c.GetType.Name = "MWFFileView")
+                       Dim thumbnails As Object = Nothing
+                       Do
+                           Application.DoEvents()
+                           Dim worker As Threading.Thread = FieldOf(FieldOf(view, "vfs"), "worker")
+                           thumbnails = FieldOf(view, "thumbCreator")
+                           If worker IsNot Nothing AndAlso Not worker.IsAlive AndAlso thumbnails IsNot Nothing Then Exit Do
+                       Loop
+                       Dim lock As Object = FieldOf(thumbnails, "lockobject")
+                       Do Until Threading.Monitor.TryEnter(lock)
+                           Application.DoEvents()
+                       Loop
+                       Try
+                           If path Is Nothing Then
+                               all.OfType(Of Button).First(Function(b) b.Text.Contains("Cancel")).PerformClick()
+                           Else
+                               all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                               all.OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
+                           End If
+                       Finally
+                           Threading.Monitor.Exit(lock)
+                       End Try
                    End Sub)
     End Sub
+
+    Private Function FieldOf(ByVal owner As Object, ByVal name As String) As Object
+        Return owner.GetType.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner)
+    End Function
 
     ''' <summary>
     ''' Mono shows a file dialog in a form of its own, titled for opening or saving.
