@@ -33,7 +33,7 @@ Friend Module Dialogs
     Public Function AnswerMessage(ByVal result As DialogResult) As List(Of String)
         Dim texts As New List(Of String)
         AnswerNext(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
-                                                                     texts.Add(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                                                     texts.Add(FieldOf(f, "msgbox_text"))
                                                                      f.DialogResult = result
                                                                  End Sub)
         Return texts
