@@ -284,13 +284,16 @@ Public Class AY38912
             '14	1	1	0	/	\/\/\/\	\	-1	-0.066666	15
             '15	1	1	1	/|_________________	0	0	0
             Dim channelNo As Integer
+            ' The one envelope steps at most once per tick, however many channels use it.
+            Dim envStepped As Boolean = False
             For channelNo = 0 To 2
                 If Not _currRenderState.currSound(channelNo) Is Nothing Then
                     If _currRenderState.currSound(channelNo).hardwardEnvShape = EEnvelopeShape.None Then
                         samplebufs(channelNo)(sampleOffset) = samplebufs(channelNo)(sampleOffset) * _currRenderState.currSound(channelNo).amstradvolume
                     Else
                         'applying to update every current env period of time, where an env period is:
-                        If _currRenderState.currTick Mod _currRenderState.currEnvPeriod = 0 Then
+                        If Not envStepped AndAlso _currRenderState.currTick Mod _currRenderState.currEnvPeriod = 0 Then
+                            envStepped = True
                             'adjust volume by current volume step direction
                             _currRenderState.currEnvVolume += _currRenderState.currEnvDirection
                             'if current volume overflows its max range
@@ -554,6 +557,8 @@ Public Class AY38912
             '14	1	1	0	/	\/\/\/\	\	-1	-0.066666	15
             '15	1	1	1	/|_________________	0	0	0
             Dim channelNo As Integer
+            ' The one envelope steps at most once per tick, however many channels use it.
+            Dim envStepped As Boolean = False
             For channelNo = 0 To 2
                 If Not _currRenderState.currSound(channelNo) Is Nothing Then
                     If _currRenderState.currSound(channelNo).hardwardEnvShape = EEnvelopeShape.None Then
@@ -561,7 +566,8 @@ Public Class AY38912
                         samplebufs(channelNo)(sampleOffset) = samplebufs(channelNo)(sampleOffset) * _currRenderState.currSound(channelNo).amstradvolume
                     Else
                         'applying to update every current env period of time, where an env period is:
-                        If _currRenderState.currTick Mod (_currRenderState.currEnvPeriod / 16) = 0 Then
+                        If Not envStepped AndAlso _currRenderState.currTick Mod (_currRenderState.currEnvPeriod / 16) = 0 Then
+                            envStepped = True
                             'adjust volume by current volume step direction
                             _currRenderState.currEnvVolume += _currRenderState.currEnvDirection
                             'if current volume overflows its max range
@@ -626,7 +632,7 @@ Public Class AY38912
                             End If
                         End If
                         ' The 0/1 bit times the shared envelope volume (0..15) is the level.
-                        ' Every enveloped channel uses and advances the same envelope state.
+                        ' Every enveloped channel uses the same envelope state.
                         samplebufs(channelNo)(sampleOffset) = CType(samplebufs(channelNo)(sampleOffset) * _currRenderState.currEnvVolume, Short)
                     End If
                 End If
@@ -795,7 +801,8 @@ Public Class AY38912
         Dim noiseVal As Boolean = False
 
 
-        Dim totalLen As Integer = calcTotalTicks()
+        ' calcTotalTicks counts microseconds, and this method counts 22050 Hz samples.
+        Dim totalLen As Integer = CType(calcTotalTicks() / (1000000 / OUTPUT_FREQUENCY), Integer)
 
         'array of 16bit values needed for wav
         Dim samplebufs(NUM_CHANNELS - 1)() As Short
@@ -917,7 +924,9 @@ Public Class AY38912
             For chanNo = 0 To 2
                 If Not currSound(chanNo) Is Nothing Then
                     If currSound(chanNo).hardwardEnvShape = EEnvelopeShape.None Then
-                        samplebufs(chanNo)(currSample) = CType(samplebufs(chanNo)(currSample) * (currSound(chanNo).amstradvolume * 1000), Short)
+                        ' Volume 15 gives 10000, as in the block renderers, so the three-channel
+                        ' sum stays inside Short.
+                        samplebufs(chanNo)(currSample) = CType(samplebufs(chanNo)(currSample) * (currSound(chanNo).amstradvolume * 10000 \ 15), Short)
                     End If
                 End If
             Next

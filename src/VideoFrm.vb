@@ -48,11 +48,13 @@ Public Class VideoFrm
 				_paramFrm.txtEndFrame.Text = (fg.FrameCount - 1).ToString
                 If _paramFrm.ShowDialog() = DialogResult.OK Then
                     _filePath = OpenFileDialog1.FileName
-					_movieFramesOriginal = New List(Of Bitmap)
+					' The new frames and sizes are kept apart until all are made, so a load that
+					' fails leaves the video already shown whole.
+					Dim framesOriginal As New List(Of Bitmap)
 					' Text is converted implicitly, so non-numeric input throws and is reported by
 					' the Catch below.
-					_spriteHeight = _paramFrm.txtHeight.Text
-					_spriteWidth = _paramFrm.txtWidth.Text
+					Dim spriteHeight As Integer = _paramFrm.txtHeight.Text
+					Dim spriteWidth As Integer = _paramFrm.txtWidth.Text
 					Dim frameSkip As Integer = Convert.ToInt32(_paramFrm.txtFrameSkip.Value)
                     ' 40ms per source frame, stretched by the skip, e.g. a skip of 2 plays every
                     ' 80ms.
@@ -63,18 +65,22 @@ Public Class VideoFrm
 						' The skip tests the absolute frame index, not the distance from
 						' startFrame, e.g. start 3 with skip 2 keeps 4, 6, 8.
 						if frameSkip = 1 OrElse (movieFrame mod frameSkip = 0) Then
-							Dim bmp As Bitmap = fg.GetImage(movieFrame)
-							bmp = createThumbnail(bmp, _spriteWidth, _spriteHeight)
-							_movieFramesOriginal.Add(bmp)
+							Using bmp As Bitmap = fg.GetImage(movieFrame)
+								framesOriginal.Add(createThumbnail(bmp, spriteWidth, spriteHeight))
+							End Using
 						End If
                     Next movieFrame
 
-                    _movieFramesAmstrad = New List(Of Sprite)
-                    For Each bmp As Bitmap In _movieFramesOriginal
-                        Dim spr As New Sprite(_spriteWidth, _spriteHeight)
+                    Dim framesAmstrad As New List(Of Sprite)
+                    For Each bmp As Bitmap In framesOriginal
+                        Dim spr As New Sprite(spriteWidth, spriteHeight)
                         spr.ImportImage(bmp, _spriteSet)
-                        _movieFramesAmstrad.Add(spr)
+                        framesAmstrad.Add(spr)
                     Next
+                    _movieFramesOriginal = framesOriginal
+                    _movieFramesAmstrad = framesAmstrad
+                    _spriteHeight = spriteHeight
+                    _spriteWidth = spriteWidth
                     Timer1.Enabled = True
                     btnApply.Enabled = False
                     btnCancel.Enabled = False
@@ -119,6 +125,8 @@ Public Class VideoFrm
             ' Works on a copy, so stored frames change only when Apply is pressed.
             Dim spr As Sprite = _movieFramesAmstrad(_currFrame).MakeCopy
             spr.ImportImage(bb2, _spriteSet)
+            bb.Dispose()
+            bb2.Dispose()
             SpriteEditor1.SelectedSprite = spr
             SpriteEditor1.Refresh()
         End If
@@ -149,6 +157,7 @@ Public Class VideoFrm
     End Sub
 
     Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnApply.Click
+        If _movieFramesOriginal Is Nothing Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         ' Rebuilt from the originals each time, so repeated Apply does not stack brightness.
         _movieFramesAmstrad = New List(Of Sprite)
@@ -166,19 +175,26 @@ Public Class VideoFrm
     End Sub
 
     Private Sub btnAssembly_Click(sender As Object, e As EventArgs) Handles btnAssembly.Click
+        ' Nothing to generate until a video has been loaded.
+        If _movieFramesAmstrad Is Nothing Then Exit Sub
         Dim timerWas As Boolean
         timerWas = Timer1.Enabled
         Timer1.Enabled = False
 
          Dim s= InputBox("Enter x (bytes), y (pixels) location (top left) to draw at:")
-        ' Input must contain a comma, otherwise the timer is restored and nothing is generated.
-        If Split(s, ",").Length < 2 Then
+        ' Input must be two numbers split by a comma, otherwise the timer is restored and nothing
+        ' is generated.
+        If Split(s, ",").Length < 2 OrElse Not IsNumeric(Split(s, ",")(0)) OrElse Not IsNumeric(Split(s, ",")(1)) Then
             Timer1.Enabled = timerWas
             Exit Sub
         End If
         ' offset.Y indexes that 200 entry table, so offset.Y plus the sprite height must stay
-        ' within rows 0-199. offset.X is added as a byte count.
+        ' within rows 0-199, or nothing is generated. offset.X is added as a byte count.
         Dim offset As New Point(Split(s, ",")(0), Split(s, ",")(1))
+        If offset.Y < 0 OrElse offset.Y + _spriteHeight > 200 Then
+            Timer1.Enabled = timerWas
+            Exit Sub
+        End If
 
         'Plotting points
         '- each line in a char is 2048 bytes (&0800) greater than line above
@@ -315,11 +331,13 @@ Public Class VideoFrm
         Dim gr As Graphics = Graphics.FromImage(thumb)
         gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         gr.DrawImage(img, New Rectangle(0, 0, w, h), New Rectangle(0, 0, img.Width, img.Height), GraphicsUnit.Pixel)
+        gr.Dispose()
 
         Dim frm As New Form
         Dim pic As New PictureBox
         pic.Image = thumb
         frm.Controls.Add(pic)
+        frm.Dispose()
 
         Return thumb
     End Function

@@ -6,9 +6,10 @@
 ''' </summary>
 Friend Module Dialogs
     ''' <summary>
-    ''' The first window matching that opens after this call gets answered, once.
+    ''' The first window matching that opens after this call gets answered, once. The timer it
+    ''' returns is still running while no such window has opened.
     ''' </summary>
-    Public Sub AnswerNext(ByVal matches As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
+    Public Function AnswerNext(ByVal matches As Func(Of Form, Boolean), ByVal answer As Action(Of Form)) As Timer
         Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim t As New Timer With {.Interval = 30}
         AddHandler t.Tick, Sub()
@@ -21,7 +22,8 @@ Friend Module Dialogs
                                Next
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     Public Sub Answer(Of T As Form)(ByVal answer As Action(Of T))
         AnswerNext(Function(f) TypeOf f Is T, Sub(f) answer(DirectCast(f, T)))
@@ -42,13 +44,13 @@ Friend Module Dialogs
     ''' <summary>
     ''' An InputBox: the text typed, then OK.
     ''' </summary>
-    Public Sub AnswerInput(ByVal text As String)
-        AnswerNext(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso f.Controls.OfType(Of Button).Any(Function(b) b.Text = "OK"), _
-                   Sub(f)
-                       f.Controls.OfType(Of TextBox).First.Text = text
-                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-                   End Sub)
-    End Sub
+    Public Function AnswerInput(ByVal text As String) As Timer
+        Return AnswerNext(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso f.Controls.OfType(Of Button).Any(Function(b) b.Text = "OK"), _
+                          Sub(f)
+                              f.Controls.OfType(Of TextBox).First.Text = text
+                              f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                          End Sub)
+    End Function
 
     ''' <summary>
     ''' A file dialog: the path typed into its file name box, then its Open or Save button; with no

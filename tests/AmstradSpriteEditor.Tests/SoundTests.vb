@@ -181,6 +181,29 @@ Public Class SoundTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheRenderersKeepTheSoundsLengthLevelsAndEnvelopeSpeed()
+        ' three loud channels for 10 hundredths: 2205 samples at 22050 Hz, mixed inside Short
+        Dim ay As New AY38912
+        For ch As Byte = 0 To 2
+            ay.AddSound(0, ch, 15, 239, 10, AY38912.EEnvelopeShape.None, 0, 0)
+        Next
+        Dim wav As Byte() = ay.RenderToWAVOLD().ToArray
+        Assert.Equal(44 + 2205 * 2, wav.Length)
+
+        ' one envelope shared by two channels ramps as fast as it does for one: twice the level
+        Dim one As New AY38912, two As New AY38912
+        one.AddSound(0, 0, 15, 10, 10, AY38912.EEnvelopeShape.RampUpStayUp, 100, 0)
+        two.AddSound(0, 0, 15, 10, 10, AY38912.EEnvelopeShape.RampUpStayUp, 100, 0)
+        two.AddSound(0, 1, 15, 10, 10, AY38912.EEnvelopeShape.RampUpStayUp, 100, 0)
+        Dim oneSamples As Byte() = one.RenderToWAVEntirity().ToArray
+        Dim twoSamples As Byte() = two.RenderToWAVEntirity().ToArray
+        Assert.Equal(oneSamples.Length, twoSamples.Length)
+        For i As Integer = 44 To oneSamples.Length - 2 Step 2
+            Assert.Equal(2 * BitConverter.ToInt16(oneSamples, i), CInt(BitConverter.ToInt16(twoSamples, i)))
+        Next
+    End Sub
+
     ''' <summary>
     ''' A YM5 file of 50 frames of a steady tone on channel A.
     ''' </summary>
