@@ -12,10 +12,10 @@ Imports System.Text
         Set(ByVal value As String)
             ' Name is used as an assembler label, so a leading digit gets an "S" and spaces are
             ' removed, e.g. "1 up" becomes "S1up". A null value throws here.
+            value = value.Replace(" ", "")
             If value.Length > 0 AndAlso IsNumeric(value.Chars(0)) Then
                 value = "S" + value
             End If
-            value = value.Replace(" ", "")
             _name = value
             ' Every rename bumps the version, even when the cleaned name is unchanged.
             _version += 1

@@ -42,7 +42,7 @@ Public MustInherit Class AmstradGraphic
     End Function
     ''' <summary>
     ''' Keeps the top-left overlap and pads new cells with pen 0, e.g. 8x8 to 12x4 keeps columns 0-7
-    ''' of rows 0-3. No undo point is made.
+    ''' of rows 0-3. No undo point is made, and the undo and redo points of the old size are dropped.
     ''' </summary>
     Public Sub Resize(ByVal newWidth As Integer, ByVal newHeight As Integer)
         Dim newSprite As New Sprite(newWidth, newHeight)
@@ -59,6 +59,8 @@ Public MustInherit Class AmstradGraphic
         Me.Width = newWidth
         Me.Height = newHeight
         pixels = newSprite.pixels
+        _undoPixels.Clear()
+        _redoPixels.Clear()
         _version += 1
     End Sub
     ''' <summary>
@@ -162,6 +164,7 @@ Public MustInherit Class AmstradGraphic
                 Next
             Next
         Next
+        If newBMP IsNot aBMP Then newBMP.Dispose()
 
         _version += 1
     End Sub
@@ -351,11 +354,13 @@ Public MustInherit Class AmstradGraphic
             Dim gr As Graphics = Graphics.FromImage(bmp)
             gr.InterpolationMode = InterpolationMode.HighQualityBicubic
             gr.DrawImage(img, New Rectangle(0, 0, w, h), New Rectangle(0, 0, img.Width, img.Height), GraphicsUnit.Pixel)
+            gr.Dispose()
 
             Dim frm As New Form
             Dim pb As New System.Windows.Forms.PictureBox()
             pb.Image = bmp
             frm.Controls.Add(pb)
+            frm.Dispose()
 
 
             Return bmp

@@ -10,10 +10,10 @@ Public Class BaseAmspriteObject
             Return _name
         End Get
         Set(ByVal Value As String)
-            ' can't start with a number...
-            If (value.Length > 0 AndAlso IsNumeric(value.Chars(0))) Then value = "S" & value
             ' can't have spaces
             value = value.Replace(" ", "")
+            ' can't start with a number...
+            If (value.Length > 0 AndAlso IsNumeric(value.Chars(0))) Then value = "S" & value
             _name = value
             _version += 1
         End Set

@@ -62,7 +62,10 @@ Public Class ImageImportFrm
                 Next
             Next
 
+            ' The previous adjusted copy is let go, the unadjusted thumbnail kept.
+            Dim shown As Image = Me.PictureBox1.Image
             Me.PictureBox1.Image = bmp
+            If shown IsNot _bmp Then shown.Dispose()
             _sprite.ImportImage(bmp, _spriteSet)
             Me.SpriteEditor1.Refresh()
         End If
@@ -75,11 +78,13 @@ Public Class ImageImportFrm
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
         ' The whole source is stretched to w by h, ignoring aspect ratio.
         g.DrawImage(img, New Rectangle(0, 0, w, h), New Rectangle(0, 0, img.Width, img.Height), GraphicsUnit.Pixel)
+        g.Dispose()
 
         Dim f As New Form
         Dim p As New PictureBox
         p.Image = bmp
         f.Controls.Add(p)
+        f.Dispose()
 
         Return bmp
     End Function

@@ -2,6 +2,10 @@ Public Class InkSelect
     Private _spriteSet As SpriteSet
     Private _inksCopy(15) As Byte
     ''' <summary>
+    ''' The one bold font that marks the palette colours in use.
+    ''' </summary>
+    Private _boldFont As Font
+    ''' <summary>
     ''' Indexed by palette position, so it needs an entry for every colour in SpriteSet.Palette.
     ''' </summary>
     Private _paletteNames() As String = { _
@@ -36,6 +40,7 @@ Public Class InkSelect
 
     Public Sub New(ByVal aSpriteSet As SpriteSet)
         InitializeComponent()
+        _boldFont = New Font(lvPalette.Font, FontStyle.Bold)
 
         _spriteSet = aSpriteSet
 
@@ -76,7 +81,7 @@ Public Class InkSelect
                 lvi.Tag = i
 
                 ' Palette rows were added in palette order, so row b is palette colour b.
-                lvPalette.Items(b).Font = New Font(lvPalette.Font, FontStyle.Bold)
+                lvPalette.Items(b).Font = _boldFont
             End If
             i += 1
         Next

@@ -117,6 +117,10 @@ Public Class LevelDesigner
             ' Build Columns and Rows
             tblLevel.ColumnCount = _selectedLevel.Width
             tblLevel.RowCount = _selectedLevel.Height
+            ' Cells of a larger level shown before go, so none is left outside this level.
+            For Each aControl As Control In tblLevel.Controls.Cast(Of Control)().ToArray()
+                If tblLevel.GetColumn(aControl) >= tblLevel.ColumnCount OrElse tblLevel.GetRow(aControl) >= tblLevel.RowCount Then aControl.Dispose()
+            Next
 
             ' Add Column Definitions
             tblLevel.ColumnStyles.Clear()
@@ -268,8 +272,8 @@ Public Class LevelDesigner
     Private Sub lvSpriteGallery_ItemActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvSpriteGallery.ItemActivate
         Dim aSprite As Sprite = lvSpriteGallery.SelectedItems(0).Tag
         Dim aTileID As String = InputBox("Enter Tile ID", "", aSprite.LevelTileID.ToString)
-        ' Cancel returns "", so nothing changes. The upper bound keeps the value within a Byte.
-        If (aTileID <> "") AndAlso IsNumeric(aTileID) AndAlso (CInt(aTileID) < 256) Then
+        ' Cancel returns "", so nothing changes. The bounds keep the value within a Byte.
+        If (aTileID <> "") AndAlso IsNumeric(aTileID) AndAlso (CInt(aTileID) >= 0) AndAlso (CInt(aTileID) < 256) Then
 
             ' Set Tile Value
             aSprite.LevelTileID = CByte(aTileID)
@@ -347,6 +351,8 @@ Public Class LevelDesigner
                 _selectedLevel = _spriteSet.LevelList(0)
             Else
                 _selectedLevel = Nothing
+                ' No level is left to show, so the grid is emptied.
+                tblLevel.Controls.Clear()
             End If
 
             ' Rebuild Level List

@@ -100,6 +100,7 @@ Public Class PlusSprite
 
             Next
         Next
+        If tmpBMP IsNot aBMP Then tmpBMP.Dispose()
         ' Bumping _version marks the sprite as changed after the import.
         _version += 1
     End Sub

@@ -135,11 +135,15 @@ Partial Public Class SpriteEditor
                         End If
 
                         If BackgroundImage Is Nothing Then
-                            e.Graphics.FillRectangle(New SolidBrush(pixColour), rect)
+                            Using brush As New SolidBrush(pixColour)
+                                e.Graphics.FillRectangle(brush, rect)
+                            End Using
                         Else
                             ' With a background image set, pixels are drawn at alpha 128 so the
                             ' image shows through.
-                            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(128, pixColour)), rect)
+                            Using brush As New SolidBrush(Color.FromArgb(128, pixColour))
+                                e.Graphics.FillRectangle(brush, rect)
+                            End Using
                         End If
                     End If
                 Next
@@ -149,7 +153,7 @@ Partial Public Class SpriteEditor
 
             If (ShowGridLines) Then
                 For x As Integer = 0 To _selectedSprite.Width - 1
-                    If e.ClipRectangle.IntersectsWith(New Rectangle(x * PixWidth, 0, x * PixWidth, _selectedSprite.Height * PixHeight)) Then
+                    If e.ClipRectangle.IntersectsWith(New Rectangle(x * PixWidth, 0, x * PixWidth + 1, _selectedSprite.Height * PixHeight)) Then
                         e.Graphics.DrawLine(Pens.DarkKhaki, x * PixWidth, 0, x * PixWidth, PixHeight * _selectedSprite.Height)
                     End If
                 Next
@@ -162,13 +166,13 @@ Partial Public Class SpriteEditor
     End Sub
 
     ''' <summary>
-    ''' Always uses the fit-to-control scale, whatever Zoom is. With a 320-wide control and a
-    ''' 16-wide sprite, x = 45 maps to column 2.
+    ''' Uses the scale the cells are painted at: with Zoom on, a 320-wide control and a 16-wide
+    ''' sprite, x = 45 maps to column 2.
     ''' </summary>
     Private Function mouseToPixel(ByVal mouseLoc As Point) As Point
         Dim thePixel As Point
-        thePixel.X = mouseLoc.X \ (Me.Width \ _selectedSprite.Width)
-        thePixel.Y = mouseLoc.Y \ (Me.Height \ _selectedSprite.Height)
+        thePixel.X = mouseLoc.X \ PixWidth
+        thePixel.Y = mouseLoc.Y \ PixHeight
         Return thePixel
     End Function
 

@@ -287,6 +287,7 @@ Public Class SpriteSet
         For co As Integer = 0 To 15
             pal.Entries(co) = Palette(Inks(co))
         Next
+        col16bmp.Dispose()
         tmpBMP.Palette = pal
         Return tmpBMP
     End Function

@@ -44,6 +44,31 @@ Public Class LevelDesignerTests
     End Sub
 
     <Fact>
+    Public Sub ShowsTheSelectedLevelsCellsAndTakesTileIDsInAByte()
+        Dim project As New SpriteSet
+        Dim wall As New Sprite(4, 4) With {.Name = "wall", .LevelTileID = 3}
+        project.ImageList.Add(wall)
+        Using designer As New LevelDesigner(project)
+            designer.Show()
+            addLevel(designer, "big", "5", "4")
+            addLevel(designer, "small", "3", "2")
+            Assert.Equal(6, designer.tblLevel.Controls.Count)
+            designer.lvLevels.Items(0).Selected = True
+            Assert.Equal(20, designer.tblLevel.Controls.Count)
+
+            ' a tile ID is set by activating the sprite in the gallery; a negative one is refused
+            Dim activate As Reflection.MethodInfo = GetType(ListView).GetMethod("OnItemActivate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each typed As String In {"7", "-1"}
+                designer.lvSpriteGallery.Items(0).Selected = True
+                AnswerInput(typed)
+                activate.Invoke(designer.lvSpriteGallery, New Object() {EventArgs.Empty})
+            Next
+            Assert.Equal(7, wall.LevelTileID)
+            Assert.Equal("wall 7", designer.lvSpriteGallery.Items(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ANonNumericWidthAddsNoLevel()
         Dim project As New SpriteSet
         Using designer As New LevelDesigner(project)

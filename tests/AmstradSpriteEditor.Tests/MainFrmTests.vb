@@ -142,6 +142,9 @@ Public Class MainFrmTests
             Assert.True(frm.SpriteEditor1.ShowGridLines)
             frm.mnuZoom.PerformClick()
             Assert.False(frm.SpriteEditor1.Zoom)
+            ' unzoomed, a Mode 0 cell is 4 by 2 screen pixels, and the cell under the mouse is drawn
+            Press(frm.SpriteEditor1, MouseButtons.Left, 2 * 4 + 1, 1 * 2 + 1)
+            Assert.Equal("5555/5515", pixelsOf(spr))
         End Using
     End Sub
 
@@ -154,6 +157,9 @@ Public Class MainFrmTests
             frm.mnuCopy.PerformClick()
             Assert.Equal("ship(COPY)", project.ImageList(1).Name)
             Assert.Equal("0000/0007", pixelsOf(project.ImageList(1)))
+            ' undo points from before a resize do not come back at the new size
+            frm.mnuFlipHorizontal.PerformClick()
+            frm.mnuFlipHorizontal.PerformClick()
 
             Answer(Of NewSpriteFrm)(Sub(d)
                                         Assert.Equal("ship", d.txtName.Text)
@@ -168,6 +174,8 @@ Public Class MainFrmTests
             Assert.Equal("bigship", spr.Name)
             Assert.Equal("000000/000700/000000", pixelsOf(spr))
             Assert.True(spr.GenerateVerticalMirror)
+            spr.Undo()
+            Assert.Equal("000000/000700/000000", pixelsOf(spr))
 
             frm.mnuDelete.PerformClick()
             Assert.Equal(1, project.ImageList.Count)
