@@ -286,7 +286,7 @@ Public Class AY38912
             Dim channelNo As Integer
             ' The one envelope steps at most once per tick, however many channels use it.
             Dim envStepped As Boolean = False
-            For channelNo = 0 To 2
+            For channelNo = 0 To NUM_CHANNELS - 1
                 If Not _currRenderState.currSound(channelNo) Is Nothing Then
                     If _currRenderState.currSound(channelNo).hardwardEnvShape = EEnvelopeShape.None Then
                         samplebufs(channelNo)(sampleOffset) = samplebufs(channelNo)(sampleOffset) * _currRenderState.currSound(channelNo).amstradvolume
@@ -359,10 +359,10 @@ Public Class AY38912
 
         'convert to 44100 needed for wav
         'actually I don't understand why 351  works, but it does, instead of 368 (16000000/45351) vs 16000000/45351
-        Dim nearestToThreeSixtyEight As Single = 45.351475F
+        Dim ticksPerOutputSample As Single = 45.351475F
         ''For each block of 368 samples in our input we must find the average and output to our current output sample.
         ''for 44100 sample wav then we have a sample every 1/44100 of a second. At 22050,000 freq in our ay39812 emulator
-        Dim averageOfBlockAtChannelAllTen As Short
+        Dim averageLevel As Short
         'will most likely not fill the buffer as ampstrad freq at 22050 simulator is 80% of the frequency of the wav output we want for normal speed (44100 rather than 22050)
         Dim numSamplesOut As Integer = CType((sampleCountDesired * 0.02205), Integer)
         ' 45.351475 is 1000000/22050 ticks per output sample, and 0.02205 is its inverse. A
@@ -374,24 +374,24 @@ Public Class AY38912
         Dim sum As Short
         Dim sampleIndex As Integer
         For sampleIndex = 0 To numSamplesOut - 1
-            For chanNo As Integer = 0 To 2
+            For chanNo As Integer = 0 To NUM_CHANNELS - 1
                 ' Rounded bounds make windows of 45 or 46 ticks, so the Short sum peaks at
                 ' 46*15 = 690.
-                Dim inBlockIndex As Integer = CType(sampleIndex * nearestToThreeSixtyEight, Integer)
-                Dim maxIndex As Integer = CType(((sampleIndex + 1) * nearestToThreeSixtyEight) - 1, Integer)
+                Dim inBlockIndex As Integer = CType(sampleIndex * ticksPerOutputSample, Integer)
+                Dim maxIndex As Integer = CType(((sampleIndex + 1) * ticksPerOutputSample) - 1, Integer)
 
                 sum = 0
                 ' Math.Min keeps the last window inside the input buffer.
                 For sampleOffset = inBlockIndex To Math.Min(maxIndex, samplebufs(chanNo).Length - 1)
                     sum += samplebufs(chanNo)(sampleOffset)
                 Next
-                averageOfBlockAtChannelAllTen = CType(sum / ((maxIndex - inBlockIndex) + 1), Short)
+                averageLevel = CType(sum / ((maxIndex - inBlockIndex) + 1), Short)
 
                 'average is bang in bound for volume by time to convert sample to 16 bit multiply average of block by 10000 to get in bound average of 0 to 32767 bound
                 'multiply average of block by short.maxvalue/3(max number of active channels) so we have our average for each channel (value 1 to 32767)
                 'Then mix the 3 channels together, add the 3 averages, thus adding the volume up (value 1 to 98301), then mod 32768 (short.maxvalue +1) so if the result is actually larger 
                 'than the short.maxvalue then get what is left over i.e. volume is any value from 0 to 32767
-                outputSampleset(chanNo)(sampleIndex) = CType(_volumes(averageOfBlockAtChannelAllTen) * 10000, Short)
+                outputSampleset(chanNo)(sampleIndex) = CType(_volumes(averageLevel) * 10000, Short)
             Next
 
         Next
@@ -559,7 +559,7 @@ Public Class AY38912
             Dim channelNo As Integer
             ' The one envelope steps at most once per tick, however many channels use it.
             Dim envStepped As Boolean = False
-            For channelNo = 0 To 2
+            For channelNo = 0 To NUM_CHANNELS - 1
                 If Not _currRenderState.currSound(channelNo) Is Nothing Then
                     If _currRenderState.currSound(channelNo).hardwardEnvShape = EEnvelopeShape.None Then
                         ' A 0/1 bit times the channel volume gives a level from 0 to volume.
@@ -646,10 +646,10 @@ Public Class AY38912
 
         'convert to 44100 needed for wav
         'actually I don't understand why 351  works, but it does, instead of 368 (16000000/45351) vs 16000000/45351
-        Dim nearestToThreeSixtyEight As Single = 5.6689343F
+        Dim ticksPerOutputSample As Single = 5.6689343F
         ''For each block of 368 samples in our input we must find the average and output to our current output sample.
         ''for 44100 sample wav then we have a sample every 1/44100 of a second. At 22050,000 freq in our ay39812 emulator
-        Dim averageOfBlockAtChannelAllTen As Short
+        Dim averageLevel As Short
         'will most likely not fill the buffer as ampstrad freq at 22050 simulator is 80% of the frequency of the wav output we want for normal speed (44100 rather than 22050)
         Dim numSamplesOut As Integer = CType((sampleCountDesired * 0.1764), Integer)
         ' 5.6689343 is 125000/22050, the input ticks per output sample, and 0.1764 is its
@@ -662,11 +662,11 @@ Public Class AY38912
         Dim sum As Short
         Dim sampleIndex As Integer
         For sampleIndex = 0 To numSamplesOut - 1
-            For chanNo As Integer = 0 To 2
+            For chanNo As Integer = 0 To NUM_CHANNELS - 1
                 ' CType rounds, so windows alternate between 5 and 6 ticks: index 0 covers
                 ' 0..5 and index 1 covers 6..10. The Short sum peaks at 6*15 = 90.
-                Dim inBlockIndex As Integer = CType(sampleIndex * nearestToThreeSixtyEight, Integer)
-                Dim maxIndex As Integer = CType(((sampleIndex + 1) * nearestToThreeSixtyEight) - 1, Integer)
+                Dim inBlockIndex As Integer = CType(sampleIndex * ticksPerOutputSample, Integer)
+                Dim maxIndex As Integer = CType(((sampleIndex + 1) * ticksPerOutputSample) - 1, Integer)
 
                 sum = 0
                 For sampleOffset = inBlockIndex To Math.Min(maxIndex, samplebufs(chanNo).Length - 1)
@@ -675,13 +675,13 @@ Public Class AY38912
                 ' The rounded average is a level from 0 to 15 and is used as an index into
                 ' _volumes. Any higher level, from an amstradvolume above 15, would fall
                 ' outside the table.
-                averageOfBlockAtChannelAllTen = CType(sum / ((maxIndex - inBlockIndex) + 1), Short)
+                averageLevel = CType(sum / ((maxIndex - inBlockIndex) + 1), Short)
 
                 'average is bang in bound for volume by time to convert sample to 16 bit multiply average of block by 10000 to get in bound average of 0 to 32767 bound
                 'multiply average of block by short.maxvalue/3(max number of active channels) so we have our average for each channel (value 1 to 32767)
                 'Then mix the 3 channels together, add the 3 averages, thus adding the volume up (value 1 to 98301), then mod 32768 (short.maxvalue +1) so if the result is actually larger 
                 'than the short.maxvalue then get what is left over i.e. volume is any value from 0 to 32767
-                outputSampleset(chanNo)(sampleIndex) = CType(_volumes(averageOfBlockAtChannelAllTen) * 10000, Short)
+                outputSampleset(chanNo)(sampleIndex) = CType(_volumes(averageLevel) * 10000, Short)
             Next
 
         Next
@@ -744,7 +744,7 @@ Public Class AY38912
         binaryWriter.Write(CType(1, UShort))
         'sample rate is technically dword but we can't have 44010 as a dword (we
         'may as well use an unsigned int
-        binaryWriter.Write(CType(22050, UInteger))
+        binaryWriter.Write(CType(OUTPUT_FREQUENCY, UInteger))
         'byte rate
         binaryWriter.Write(CType(44100, UInteger))
 
@@ -783,7 +783,7 @@ Public Class AY38912
                 Dim timePosOfLastSoundMillis As Integer = soundsOnChannel.Keys(soundsOnChannel.Count - 1)
                 Dim lastSoundInfo As soundInfo = soundsOnChannel(timePosOfLastSoundMillis)
                 'units of duration are in 1/100th of sec i.e. 10000 microsecs
-                totalSoundLenInMillis = Math.Max(totalSoundLenInMillis, CType(timePosOfLastSoundMillis + ((lastSoundInfo.duration100ths * 10)), Integer))
+                totalSoundLenInMillis = Math.Max(totalSoundLenInMillis, timePosOfLastSoundMillis + lastSoundInfo.duration100ths * 10)
             End If
         Next
 
@@ -825,7 +825,7 @@ Public Class AY38912
                     'this is in units of 10ms but we are looking up on 22,050 
                     'End After Sound
                     '200	=	200*10	=	2000 mils	=	1000 *2000/1000 millis	=	22,050 * 2000  = Sample no 44100000/22,050 = 2000 
-                    currSound(chanNo).EndAtTick = CType(currSample + (22.05 * (currSound(chanNo).duration100ths * 10)), Integer)
+                    currSound(chanNo).EndAtTick = CType(currSample + (OUTPUT_FREQUENCY / 1000 * (currSound(chanNo).duration100ths * 10)), Integer)
                     'bif noise flag is provided set it too
                     If currSound(chanNo).noise > 0 Then
                         ' noiseFreq is shared, so the last noisy trigger sets it for all
@@ -921,7 +921,7 @@ Public Class AY38912
             ''13	1	0	1	/	  /	/	0	0	15
             ''14	1	1	0	/	\/\/\/\	\	-1	-0.066666	15
             ''15	1	1	1	/|_________________	0	0	0
-            For chanNo = 0 To 2
+            For chanNo = 0 To NUM_CHANNELS - 1
                 If Not currSound(chanNo) Is Nothing Then
                     If currSound(chanNo).hardwardEnvShape = EEnvelopeShape.None Then
                         ' Volume 15 gives 10000, as in the block renderers, so the three-channel
