@@ -12,7 +12,6 @@ Public Class Sprite
     Public Sub New(ByVal aWidth As Integer, ByVal aHeight As Integer)
         MyBase.New(aWidth, aHeight)
         ' The pixels are zeroed explicitly, so a new sprite starts all pen 0.
-        Static r As New Random
         For t As Integer = 0 To pixels.Length - 1
             pixels(t) = 0
         Next
@@ -31,7 +30,7 @@ Public Class Sprite
     ''' not copied.
     ''' </summary>
     Public Overloads Overrides Function MakeCopy() As AmstradGraphic
-        Dim newSprite As New Sprite(width, height)
+        Dim newSprite As New Sprite(Width, Height)
         ' for new GUID...
         newSprite.Name = Name & "(COPY)"
         Array.Copy(pixels, newSprite.pixels, pixels.Length)
@@ -42,7 +41,7 @@ Public Class Sprite
         Dim sb As New StringBuilder
         sb.Append("." & Me.Name)
         ' One label, then every row from top to bottom with no interleaving.
-        For y As Integer = 0 To height - 1
+        For y As Integer = 0 To Height - 1
             generateLineAssembly(y, sb, mode)
         Next
         sb.Append(ControlChars.NewLine & ControlChars.NewLine)
@@ -54,10 +53,10 @@ Public Class Sprite
     ''' index.
     ''' </summary>
     Public Function GetImage(ByVal aSpriteSet As SpriteSet) As Image
-        Dim img As New Bitmap(width, height, Imaging.PixelFormat.Format32bppArgb)
+        Dim img As New Bitmap(Width, Height, Imaging.PixelFormat.Format32bppArgb)
 
-        For x As Integer = 0 To width - 1
-            For y As Integer = 0 To height - 1
+        For x As Integer = 0 To Width - 1
+            For y As Integer = 0 To Height - 1
                 Dim pen As Byte = GetPixel(x, y)
                 Dim pixelColour As Color = SpriteSet.Palette(aSpriteSet.Inks(pen))
                 img.SetPixel(x, y, pixelColour)

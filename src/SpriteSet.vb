@@ -47,8 +47,6 @@ Public Class SpriteSet
     ''' The snapshot is taken here so a new, empty project starts with no unsaved changes.
     ''' </summary>
     Public Sub New()
-        Dim changed As Boolean
-        changed = HasUnsavedChanges
         SetVersionCheckpoint()
     End Sub
 
@@ -184,9 +182,6 @@ Public Class SpriteSet
     ''' &amp;HFFF are ignored.
     ''' </summary>
     Public Shared Function PlusColourToColour(ByVal aPlusColour As UInt16) As System.Drawing.Color
-        Dim hx As String
-        hx = aPlusColour.ToString("X")
-
         Dim r As Integer = CInt(((aPlusColour And &HF0) / &H10) * 17)
         Dim g As Integer = CInt(((aPlusColour And &HF00) / &H100) * 17)
         Dim b As Integer = CInt(((aPlusColour And &HF)) * 17)
@@ -398,7 +393,6 @@ Public Class SpriteSet
                     ' but in this version, we're forcing global palettes only
                     shouldGenerate = True
                 ElseIf assemblyType = EAssemblyType.LoadingScreens AndAlso TypeOf gfx Is LoadingScreen Then
-                    shouldGenerate = True
                     shouldGenerate = True
                 ElseIf assemblyType = EAssemblyType.SpritesPlus AndAlso TypeOf gfx Is PlusSprite Then
                     shouldGenerate = True
@@ -697,8 +691,7 @@ Public Class SpriteSet
         Dim xmlReader As XmlReader = System.Xml.XmlReader.Create(stringReader)
         ' The constructor takes its checkpoint before the serializer adds the loaded items, so the
         ' result reports unsaved changes until SetVersionCheckpoint is called again.
-        Dim session As SpriteSet = CType(s.Deserialize(xmlReader), SpriteSet)
-        Return session
+        Return CType(s.Deserialize(xmlReader), SpriteSet)
     End Function
 
     Public Function toXML() As String

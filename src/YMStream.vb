@@ -39,20 +39,20 @@ Public Class YMStream
             ' the temp folder; the extracted file is expected at the input's name with "5"
             ' appended.
             If Not (txtData.StartsWith("YM5!LeOnArD!") OrElse txtData.StartsWith("YM6!LeOnArD!")) Then
-                Dim i As String = System.IO.Path.GetTempPath() + System.IO.Path.GetFileName(ymFileName) + "5"
+                Dim extractedFileName As String = System.IO.Path.GetTempPath() + System.IO.Path.GetFileName(ymFileName) + "5"
                 ' Removes a leftover copy so that a failed extraction cannot read stale data from
                 ' an earlier run.
-                If My.Computer.FileSystem.FileExists(i) Then
-                    My.Computer.FileSystem.DeleteFile(i)
+                If My.Computer.FileSystem.FileExists(extractedFileName) Then
+                    My.Computer.FileSystem.DeleteFile(extractedFileName)
                 End If
 
-                Dim c As String = """" + Application.StartupPath + "\libs\7z"" e -o""" + System.IO.Path.GetTempPath() + """ """ + ymFileName + """"
+                Dim extractCommand As String = """" + Application.StartupPath + "\libs\7z"" e -o""" + System.IO.Path.GetTempPath() + """ """ + ymFileName + """"
                 ' Waits with no timeout until 7z exits, so the extracted file is complete before
                 ' it is read.
-                Dim r As Integer = Shell(c, AppWinStyle.NormalFocus, True, -1)
-                fileData = My.Computer.FileSystem.ReadAllBytes(i)
+                Shell(extractCommand, AppWinStyle.NormalFocus, True, -1)
+                fileData = My.Computer.FileSystem.ReadAllBytes(extractedFileName)
 
-                My.Computer.FileSystem.DeleteFile(i)
+                My.Computer.FileSystem.DeleteFile(extractedFileName)
             Else
                 fileData = My.Computer.FileSystem.ReadAllBytes(ymFileName)
             End If
@@ -136,7 +136,7 @@ Public Class YMStream
                 If (frame(7) And Math.Pow(2, ch + 3)) = Math.Pow(2, ch + 3) Then noisePeriod = 0
                 If (frame(7) And Math.Pow(2, ch)) = Math.Pow(2, ch) Then tonePeriod = 1
 
-                reg.AddSound(stamp, ch, CByte(volume), CInt(tonePeriod), chipPeriod, envShape, CInt(envPeriod), CInt(noisePeriod))
+                reg.AddSound(stamp, ch, CByte(volume), tonePeriod, chipPeriod, envShape, envPeriod, noisePeriod)
             Next
 
             stamp += chipPeriod 'Next sample
