@@ -48,7 +48,7 @@ Public MustInherit Class AmstradGraphic
         Dim newSprite As New Sprite(newWidth, newHeight)
         For x As Integer = 0 To newWidth - 1
             For y As Integer = 0 To newHeight - 1
-                If (x < width AndAlso y < height) Then
+                If (x < Width AndAlso y < Height) Then
                     newSprite.SetPixel(x, y, GetPixel(x, y))
                 Else
                     newSprite.SetPixel(x, y, &H0)
@@ -93,8 +93,8 @@ Public MustInherit Class AmstradGraphic
         End If
     End Sub
     Public Sub SetPixel(ByVal x As Integer, ByVal y As Integer, ByVal pen As Byte)
-        If (x < width AndAlso y < height AndAlso x >= 0 AndAlso y >= 0) Then
-            pixels(x + y * width) = pen
+        If (x < Width AndAlso y < Height AndAlso x >= 0 AndAlso y >= 0) Then
+            pixels(x + y * Width) = pen
             _version += 1
         End If
     End Sub
@@ -103,7 +103,7 @@ Public MustInherit Class AmstradGraphic
     ''' match and keep re-queueing forever.
     ''' </summary>
     Public Sub FillFromPixel(ByVal x As Integer, ByVal y As Integer, ByVal pen As Byte)
-        If (x < width AndAlso y < height AndAlso x >= 0 AndAlso y >= 0) Then
+        If (x < Width AndAlso y < Height AndAlso x >= 0 AndAlso y >= 0) Then
             Dim penUnderCursor As Byte = GetPixel(x, y)
             If (penUnderCursor = pen) Then Exit Sub
             ' now fill
@@ -120,13 +120,13 @@ Public MustInherit Class AmstradGraphic
                     If (p.X > 0) Then
                         apointQ.Enqueue(New Point(p.X - 1, p.Y))
                     End If
-                    If (p.X < (width - 1)) Then
+                    If (p.X < (Width - 1)) Then
                         apointQ.Enqueue(New Point(p.X + 1, p.Y))
                     End If
                     If p.Y > 0 Then
                         apointQ.Enqueue(New Point(p.X, p.Y - 1))
                     End If
-                    If p.Y < (height - 1) Then
+                    If p.Y < (Height - 1) Then
                         apointQ.Enqueue(New Point(p.X, p.Y + 1))
                     End If
                 End If
@@ -150,8 +150,8 @@ Public MustInherit Class AmstradGraphic
         For t As Integer = 0 To penCount
             availableColours.Add(SpriteSet.Palette(aSpriteSet.Inks(t)))
         Next
-        For y As Integer = 0 To height - 1
-            For x As Integer = 0 To width - 1
+        For y As Integer = 0 To Height - 1
+            For x As Integer = 0 To Width - 1
                 Dim pixelColour As Color = newBMP.GetPixel(x, y)
                 Dim closestColour As Color = findClosestColour(pixelColour, availableColours.ToArray)
                 ' The first pen whose ink matches wins, so inks that appear more than once resolve
@@ -174,9 +174,9 @@ Public MustInherit Class AmstradGraphic
     ''' </summary>
     Public Sub FlipHorizontal()
         CreateUndoPoint()
-        For y As Integer = 0 To height - 1
+        For y As Integer = 0 To Height - 1
             Dim x As Integer = 0
-            Dim x2 As Integer = (width - 1)
+            Dim x2 As Integer = (Width - 1)
             Do While (x < x2)
                 Dim Pen1 As Byte = GetPixel(x, y)
                 Dim Pen2 As Byte = GetPixel(x2, y)
@@ -189,9 +189,9 @@ Public MustInherit Class AmstradGraphic
     End Sub
     Public Sub FlipVertical()
         CreateUndoPoint()
-        For x As Integer = 0 To width - 1
+        For x As Integer = 0 To Width - 1
             Dim y As Integer = 0
-            Dim y2 As Integer = (height - 1)
+            Dim y2 As Integer = (Height - 1)
             Do While (y < y2)
                 Dim Pen1 As Byte = GetPixel(x, y)
                 Dim Pen2 As Byte = GetPixel(x, y2)
@@ -208,8 +208,8 @@ Public MustInherit Class AmstradGraphic
     ''' </summary>
     Public Sub ScrollRight()
         CreateUndoPoint()
-        For y As Integer = 0 To height - 1
-            For x As Integer = width - 1 To 1 Step -1
+        For y As Integer = 0 To Height - 1
+            For x As Integer = Width - 1 To 1 Step -1
                 SetPixel(x, y, GetPixel(x - 1, y))
             Next
         Next
@@ -219,16 +219,16 @@ Public MustInherit Class AmstradGraphic
     ''' </summary>
     Public Sub ScrollLeft()
         CreateUndoPoint()
-        For y As Integer = 0 To height - 1
-            For x As Integer = 0 To width - 2
+        For y As Integer = 0 To Height - 1
+            For x As Integer = 0 To Width - 2
                 SetPixel(x, y, GetPixel(x + 1, y))
             Next
         Next
     End Sub
     Public Sub ScrollUp()
         CreateUndoPoint()
-        For x As Integer = 0 To width - 1
-            For y As Integer = 0 To height - 2
+        For x As Integer = 0 To Width - 1
+            For y As Integer = 0 To Height - 2
                 SetPixel(x, y, GetPixel(x, y + 1))
             Next
         Next
@@ -238,16 +238,16 @@ Public MustInherit Class AmstradGraphic
     ''' </summary>
     Public Sub ScrollDown()
         CreateUndoPoint()
-        For x As Integer = 0 To width - 1
-            For y As Integer = height - 1 To 1 Step -1
+        For x As Integer = 0 To Width - 1
+            For y As Integer = Height - 1 To 1 Step -1
                 SetPixel(x, y, GetPixel(x, y - 1))
             Next
         Next
     End Sub
     Public Sub Clear(ByVal aPen As Byte)
         CreateUndoPoint()
-        For y As Integer = 0 To height - 1
-            For x As Integer = 0 To width - 1
+        For y As Integer = 0 To Height - 1
+            For x As Integer = 0 To Width - 1
                 SetPixel(x, y, aPen)
             Next
         Next

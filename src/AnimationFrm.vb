@@ -56,7 +56,7 @@ Public Class AnimationFrm
         Dim nextSprite As AmstradGraphic = Nothing
         For Each lvSelectedItem As ListViewItem In lvSprites.SelectedItems
             If current Then
-                nextsprite = lvSelectedItem.Tag
+                nextSprite = lvSelectedItem.Tag
                 Exit For
             ElseIf lvSelectedItem.Tag Is _currFrame OrElse _currFrame Is Nothing Then
                 current = True

@@ -9,7 +9,7 @@ Public Class BaseAmspriteObject
         Get
             Return _name
         End Get
-        Set(ByVal Value As String)
+        Set(ByVal value As String)
             ' can't have spaces
             value = value.Replace(" ", "")
             ' can't start with a number...

@@ -89,7 +89,7 @@ Public Class ImageImportFrm
         Return bmp
     End Function
 
-    Private Sub TrackBar1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trackBrightness.ValueChanged, trackContrast.ValueChanged
+    Private Sub adjustment_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trackBrightness.ValueChanged, trackContrast.ValueChanged
         applyImageChanges()
     End Sub
 

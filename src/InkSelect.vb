@@ -111,7 +111,7 @@ Public Class InkSelect
         buildInksList()
     End Sub
 
-    Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvPalette.SelectedIndexChanged
+    Private Sub lvPalette_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvPalette.SelectedIndexChanged
         If lvPalette.SelectedItems.Count <> 1 Then
             Exit Sub
         End If

@@ -14,7 +14,7 @@ Public Class NewSpriteFrm
     ''' radSprite needs no handler: checking it unchecks one of these two, whose CheckedChanged
     ''' still fires here.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radLoadingScreen.CheckedChanged, radPlusSprite.CheckedChanged
+    Private Sub radType_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radLoadingScreen.CheckedChanged, radPlusSprite.CheckedChanged
 
         If radLoadingScreen.Checked OrElse radPlusSprite.Checked Then
             ' Width and height are locked but keep their current text, not reset.
