@@ -184,13 +184,14 @@ Public Class VideoFrm
          Dim s= InputBox("Enter x (bytes), y (pixels) location (top left) to draw at:")
         ' Input must be two numbers split by a comma, otherwise the timer is restored and nothing
         ' is generated.
-        If Split(s, ",").Length < 2 OrElse Not IsNumeric(Split(s, ",")(0)) OrElse Not IsNumeric(Split(s, ",")(1)) Then
+        Dim parts() As String = Split(s, ",")
+        If parts.Length < 2 OrElse Not IsNumeric(parts(0)) OrElse Not IsNumeric(parts(1)) Then
             Timer1.Enabled = timerWas
             Exit Sub
         End If
         ' offset.Y indexes that 200 entry table, so offset.Y plus the sprite height must stay
         ' within rows 0-199, or nothing is generated. offset.X is added as a byte count.
-        Dim offset As New Point(Split(s, ",")(0), Split(s, ",")(1))
+        Dim offset As New Point(parts(0), parts(1))
         If offset.Y < 0 OrElse offset.Y + _spriteHeight > 200 Then
             Timer1.Enabled = timerWas
             Exit Sub
